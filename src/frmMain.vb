@@ -20,9 +20,9 @@ Public Class frmMain
         System.Windows.Forms.Application.DoEvents()
         If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
             lblSourceFileLocation.Text = OpenFileDialog1.FileName
-            ' Keeps the folder of the chosen file, without the trailing backslash, as the next
+            ' Keeps the folder of the chosen file, without the trailing separator, as the next
             ' starting folder.
-            gbl_Firstfilename = Mid(OpenFileDialog1.FileName, 1, OpenFileDialog1.FileName.LastIndexOf("\"))
+            gbl_Firstfilename = Mid(OpenFileDialog1.FileName, 1, OpenFileDialog1.FileName.LastIndexOf(Path.DirectorySeparatorChar))
 
             Label_Wait.Visible = True
             lblSourceFileLocation.Visible = True
@@ -33,9 +33,9 @@ Public Class frmMain
                 Dim FirstFileFound As String = ""
                 lstMergedFiles.Items.Clear()
                 ' Mid is one-based and LastIndexOf zero-based, so +2 starts just after the last
-                ' backslash; the first two characters of the file name pick the day. Example:
+                ' separator; the first two characters of the file name pick the day. Example:
                 ' C:\Logs\05a.csv gives 05.
-                FirstFileFound = GetOldestFileFortheDay(gbl_Firstfilename, Mid(OpenFileDialog1.FileName, OpenFileDialog1.FileName.LastIndexOf("\") + 2, 2))
+                FirstFileFound = GetOldestFileFortheDay(gbl_Firstfilename, Mid(OpenFileDialog1.FileName, OpenFileDialog1.FileName.LastIndexOf(Path.DirectorySeparatorChar) + 2, 2))
                 ' An empty result means the folder had no .csv files, so only the chosen file is
                 ' converted.
                 If FirstFileFound = "" Then
@@ -52,7 +52,7 @@ Public Class frmMain
             'Next lines are to actually process a GPX file to a CVS file
             If rdoGPXFiles.Checked Then
                 Dim strSourceFileName As String = ""
-                strSourceFileName = Mid(lblSourceFileLocation.Text, lblSourceFileLocation.Text.LastIndexOf("\") + 2).Trim
+                strSourceFileName = Mid(lblSourceFileLocation.Text, lblSourceFileLocation.Text.LastIndexOf(Path.DirectorySeparatorChar) + 2).Trim
                 lstMergedFiles.Items.Clear()
                 lstMergedFiles.Items.Add(strSourceFileName)
                 If rdoGPXFiles.Checked Then
