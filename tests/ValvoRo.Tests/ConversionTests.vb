@@ -17,6 +17,11 @@ Public Class ConversionTests
         Answering("", AddressOf form.btnFindFile.PerformClick)
     End Sub
 
+    Private Shared Sub AssertShownAndWritten(form As frmMain, records As String)
+        Assert.Equal(records, File.ReadAllText("output.txt"))
+        Assert.Equal(records.Replace(vbCr, ""), form.txtComplete.Text.Replace(vbCr, ""))
+    End Sub
+
     <Fact>
     Public Sub P10DayIsMergedConvertedAndShown()
         WriteLog("logs", "05b.csv", Header, "3,T,240715,093015,33.9000000S,018.4000000E,10,0,0")
@@ -29,9 +34,7 @@ Public Class ConversionTests
 
         Assert.Equal({"0:05A.CSV", "1:05B.CSV"}, form.lstMergedFiles.Items.Cast(Of String)())
         Assert.DoesNotContain("INDEX", File.ReadAllText("CombinedOutput.txt"))
-        Dim expected = "1,33.8000000,018.3000000,2024/07/15 11:30:00" & vbCrLf & "2,33.9000000,018.4000000,2024/07/15 11:30:10" & vbCrLf
-        Assert.Equal(expected, File.ReadAllText("output.txt"))
-        Assert.Equal(expected.Replace(vbCr, ""), form.txtComplete.Text.Replace(vbCr, ""))
+        AssertShownAndWritten(form, "1,33.8000000,018.3000000,2024/07/15 11:30:00" & vbCrLf & "2,33.9000000,018.4000000,2024/07/15 11:30:10" & vbCrLf)
     End Sub
 
     <Fact>
@@ -46,9 +49,7 @@ Public Class ConversionTests
         FindFile(form, chosen)
 
         Assert.Equal({"track.gpx"}, form.lstMergedFiles.Items.Cast(Of String)())
-        Dim expected = "1,33.9100000,18.4200000,2024/07/15 11:30:05" & vbCrLf & "2,33.9200000,18.4300000,2024/07/15 11:30:15" & vbCrLf
-        Assert.Equal(expected, File.ReadAllText("output.txt"))
-        Assert.Equal(expected.Replace(vbCr, ""), form.txtComplete.Text.Replace(vbCr, ""))
+        AssertShownAndWritten(form, "1,33.9100000,18.4200000,2024/07/15 11:30:05" & vbCrLf & "2,33.9200000,18.4300000,2024/07/15 11:30:15" & vbCrLf)
     End Sub
 
     <Fact>
