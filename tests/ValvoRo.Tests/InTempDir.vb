@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ' The program keeps its settings and scratch files in the working directory, so tests run one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
