@@ -256,7 +256,7 @@ Public Class frmMain
 
                         ' Write out the processed record
                         Totalstr = Strings(1) & "," & Strings(2) & "," & Strings(3)
-                        NewDate = DateTime.ParseExact(Strings(3), "yyyy/MM/dd HH:mm:ss", Nothing)
+                        NewDate = DateTime.ParseExact(Strings(3), "yyyy/MM/dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
                         If CheckBox_5Sec.Checked Then
                             Dim WriteRecord As Boolean = False
                             ' With times in whole seconds, "more than 4 seconds" from the last
@@ -375,14 +375,14 @@ Public Class frmMain
                             MyTime = Strings(3)
                             ' DATE and TIME are joined, so 240715 and 093005 give 15 July 2024
                             ' 09:30:05.
-                            CurrentDate = DateTime.ParseExact(MyDate & MyTime, "yyMMddHHmmss", Nothing)
+                            CurrentDate = DateTime.ParseExact(MyDate & MyTime, "yyMMddHHmmss", System.Globalization.CultureInfo.InvariantCulture)
 
                             'then add the offset
                             CurrentDate = CurrentDate.AddHours(gbl_TimeZoneHours)
                             CurrentDate = CurrentDate.AddSeconds(-gbl_OffsetSeconds)
 
                             'Now write out the date
-                            Dim WriteDate As String = CurrentDate.ToString("yyyy_MM_dd HH:mm:ss")
+                            Dim WriteDate As String = CurrentDate.ToString("yyyy_MM_dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
                             ' Underscores are swapped for slashes after formatting because a "/"
                             ' inside a format string is replaced by the culture's date separator.
                             WriteDate = WriteDate.Replace("_", "/")
@@ -409,9 +409,10 @@ Public Class frmMain
             My.Computer.FileSystem.WriteAllText("output.txt", Totalstr2, True)
         End If
         NewFileContents.Close()
-        ' The filter rewrites output.txt, so the display must read it afterwards.
+        ' The filter rewrites output.txt, so the display must read it afterwards; with no record
+        ' kept there is no output.txt.
         Remove_logs_less_than_5_seconds_apart()
-        txtComplete.Text = My.Computer.FileSystem.ReadAllText("output.txt", System.Text.Encoding.ASCII)
+        If My.Computer.FileSystem.FileExists("output.txt") Then txtComplete.Text = My.Computer.FileSystem.ReadAllText("output.txt", System.Text.Encoding.ASCII)
         System.Windows.Forms.Application.DoEvents()
     End Sub
 #End Region
@@ -474,12 +475,12 @@ Public Class frmMain
 
                         tempstr = tempstr & LATITUDE & ","
                         tempstr = tempstr & LONGITUDE & ","
-                        rallycorrectDate = DateTime.ParseExact(TIME, "yyyy-MM-dd HH:mm:ss", Nothing)
+                        rallycorrectDate = DateTime.ParseExact(TIME, "yyyy-MM-dd HH:mm:ss.FFFFFFF", System.Globalization.CultureInfo.InvariantCulture)
                         'then add the offset
                         rallycorrectDate = rallycorrectDate.AddHours(gbl_TimeZoneHours)
                         rallycorrectDate = rallycorrectDate.AddSeconds(-gbl_OffsetSeconds)
                         'Now write out the date
-                        WriteDate = rallycorrectDate.ToString("yyyy_MM_dd HH:mm:ss")
+                        WriteDate = rallycorrectDate.ToString("yyyy_MM_dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
                         WriteDate = WriteDate.Replace("_", "/")
                         tempstr = tempstr & WriteDate
 
@@ -508,7 +509,7 @@ Public Class frmMain
         'Delete logs with repeating co-ordinates
         Remove_logs_less_than_5_seconds_apart()
 
-        txtComplete.Text = My.Computer.FileSystem.ReadAllText("output.txt", System.Text.Encoding.ASCII)
+        If My.Computer.FileSystem.FileExists("output.txt") Then txtComplete.Text = My.Computer.FileSystem.ReadAllText("output.txt", System.Text.Encoding.ASCII)
         System.Windows.Forms.Application.DoEvents()
     End Sub
 #End Region
@@ -516,7 +517,7 @@ Public Class frmMain
     ''' <summary>
     ''' Asks for a name, forces a .csv extension and moves output.txt into the chosen folder.
     ''' Example: A3012.txt becomes A3012.csv. Empty input or Cancel saves nothing. Because the file
-    ''' is moved, a second save needs a new conversion. Errors are swallowed.
+    ''' is moved, a second save needs a new conversion. An error is shown and nothing is saved.
     ''' </summary>
     Private Sub SaveTheResults()
         Try
@@ -533,10 +534,9 @@ Public Class frmMain
                     If FolderBrowserDialog1.ShowDialog = DialogResult.OK Then
                         If My.Computer.FileSystem.FileExists(FolderBrowserDialog1.SelectedPath & "\" & MyDataHolder) Then
                             If MessageBox.Show("There is already a file named: " & vbCrLf & FolderBrowserDialog1.SelectedPath & "\" & MyDataHolder & vbCrLf & "Do you want to continue to overwrite the file??", "Continue?", MessageBoxButtons.YesNo) = DialogResult.Yes Then
-                                ' MoveFile without the overwrite flag throws when the target
-                                ' exists, so the old file is deleted first.
-                                My.Computer.FileSystem.DeleteFile(FolderBrowserDialog1.SelectedPath & "\" & MyDataHolder)
-                                My.Computer.FileSystem.MoveFile("output.txt", FolderBrowserDialog1.SelectedPath & "\" & MyDataHolder)
+                                ' With the overwrite flag the old file is replaced only by a move
+                                ' that can be made, so a failed save keeps it.
+                                My.Computer.FileSystem.MoveFile("output.txt", FolderBrowserDialog1.SelectedPath & "\" & MyDataHolder, True)
                                 gbl_Lastfilename = FolderBrowserDialog1.SelectedPath
                                 MessageBox.Show("File has been overwritten")
                             Else
@@ -552,7 +552,7 @@ Public Class frmMain
                 End If
             End If
         Catch ex As Exception
-
+            MessageBox.Show("File did NOT save" & vbCrLf & ex.Message)
         End Try
     End Sub
     Private Sub btnSave_Click(sender As Object, e As EventArgs)

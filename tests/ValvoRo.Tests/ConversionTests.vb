@@ -34,7 +34,13 @@ Public Class ConversionTests
 
         Assert.Equal({"0:05A.CSV", "1:05B.CSV"}, form.lstMergedFiles.Items.Cast(Of String)())
         Assert.DoesNotContain("INDEX", File.ReadAllText("CombinedOutput.txt"))
-        AssertShownAndWritten(form, "1,33.8000000,018.3000000,2024/07/15 11:30:00" & vbCrLf & "2,33.9000000,018.4000000,2024/07/15 11:30:10" & vbCrLf)
+        Dim records = "1,33.8000000,018.3000000,2024/07/15 11:30:00" & vbCrLf & "2,33.9000000,018.4000000,2024/07/15 11:30:10" & vbCrLf
+        AssertShownAndWritten(form, records)
+
+        ' A culture with dots for date and time separators gives the same records.
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
+        FindFile(form, chosen)
+        AssertShownAndWritten(form, records)
     End Sub
 
     <Fact>
@@ -50,6 +56,14 @@ Public Class ConversionTests
 
         Assert.Equal({"track.gpx"}, form.lstMergedFiles.Items.Cast(Of String)())
         AssertShownAndWritten(form, "1,33.9100000,18.4200000,2024/07/15 11:30:05" & vbCrLf & "2,33.9200000,18.4300000,2024/07/15 11:30:15" & vbCrLf)
+
+        ' Fractional seconds, under a culture with dots for separators, are cut; a file with no track point gives nothing.
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
+        Run(form, "Convert_GPX_File", WriteLog("gpx", "fraction.gpx", "<trkpt lat=""-33.93"" lon=""18.44""><time>2024-07-15T09:30:25.5Z</time></trkpt>"))
+        AssertShownAndWritten(form, "1,33.9300000,18.4400000,2024/07/15 11:30:25" & vbCrLf)
+        Run(form, "Convert_GPX_File", WriteLog("gpx", "empty.gpx", "<gpx></gpx>"))
+        Assert.False(File.Exists("output.txt"))
+        Assert.Equal("", form.txtComplete.Text)
     End Sub
 
     <Fact>
@@ -84,7 +98,7 @@ Public Class ConversionTests
     End Sub
 
     <Fact>
-    Public Sub BadP10RowsAreDroppedAndAFolderWithoutCsvGivesNoMerge()
+    Public Sub BadP10RowsAreDroppedAndEmptyInputGivesNothing()
         Dim chosen = WriteLog("logs", "05a.csv", Header,
                               "1,T,240715,093005,,018.3000000E,10,0,0",
                               "2,T,240715,999999,33.8000000S,018.3000000E,10,0,0",
@@ -94,6 +108,9 @@ Public Class ConversionTests
 
         Run(form, "Convert_P10_File", chosen)
         Assert.Equal("1,33.9000000,018.4000000,2024/07/15 11:30:20" & vbCrLf, File.ReadAllText("output.txt"))
+        Run(form, "Convert_P10_File", WriteLog("logs", "07a.csv", Header, "1,C,240717,093005,33.8000000S,018.3000000E,10,0,0"))
+        Assert.False(File.Exists("output.txt"))
+        Assert.Equal("", form.txtComplete.Text)
         Assert.Equal("", Run(form, "GetOldestFileFortheDay", Path.Combine(WorkDir, "empty"), "05"))
     End Sub
 End Class

@@ -2,12 +2,13 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Gives each test a fresh temporary working directory, and the form as the program makes and shows it.
+''' Gives each test a fresh temporary working directory and its own culture, and the form as the program makes and shows it.
 ''' </summary>
 Public MustInherit Class InTempDir
     Implements IDisposable
     Protected ReadOnly WorkDir As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly OldDir As String = Environment.CurrentDirectory
+    Private ReadOnly OldCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
 
     Protected Sub New()
         Directory.CreateDirectory(WorkDir)
@@ -19,6 +20,7 @@ Public MustInherit Class InTempDir
             open.Dispose()
         Next
         Environment.CurrentDirectory = OldDir
+        Threading.Thread.CurrentThread.CurrentCulture = OldCulture
         Directory.Delete(WorkDir, True)
     End Sub
 
