@@ -30,19 +30,19 @@ Public Class frmMain
 
             ' Only P10 files are merged with the rest of the day; a GPX file is converted alone.
             If rdoP10.Checked Then
-                Dim FirstFileFound As String = ""
+                Dim MergedFile As String = ""
                 lstMergedFiles.Items.Clear()
                 ' Mid is one-based and LastIndexOf zero-based, so +2 starts just after the last
                 ' separator; the first two characters of the file name pick the day. Example:
                 ' C:\Logs\05a.csv gives 05.
-                FirstFileFound = GetOldestFileFortheDay(gbl_Firstfilename, Mid(OpenFileDialog1.FileName, OpenFileDialog1.FileName.LastIndexOf(Path.DirectorySeparatorChar) + 2, 2))
+                MergedFile = MergeFilesOfTheDay(gbl_Firstfilename, Mid(OpenFileDialog1.FileName, OpenFileDialog1.FileName.LastIndexOf(Path.DirectorySeparatorChar) + 2, 2))
                 ' An empty result means the folder had no .csv files, so only the chosen file is
                 ' converted.
-                If FirstFileFound = "" Then
+                If MergedFile = "" Then
                     lstMergedFiles.Items.Add("No Merged Files Found")
                     Convert_P10_File(lblSourceFileLocation.Text)
                 Else
-                    Convert_P10_File(FirstFileFound)
+                    Convert_P10_File(MergedFile)
                 End If
 
             End If
@@ -67,7 +67,7 @@ Public Class frmMain
     ''' in the working directory, in sorted name order. Returns "" only when the folder has no .csv
     ''' at all; otherwise the name is returned even if nothing matched.
     ''' </summary>
-    Private Function GetOldestFileFortheDay(PathToCheck As String, DayToCheck As String)
+    Private Function MergeFilesOfTheDay(PathToCheck As String, DayToCheck As String)
         Dim DirToLoopThrough As String = ""
         Dim CombinedOutput As String = "CombinedOutput.txt"
         Dim TempFilename As String = ""

@@ -111,6 +111,6 @@ Public Class ConversionTests
         Run(form, "Convert_P10_File", WriteLog("logs", "07a.csv", Header, "1,C,240717,093005,33.8000000S,018.3000000E,10,0,0"))
         Assert.False(File.Exists("output.txt"))
         Assert.Equal("", form.txtComplete.Text)
-        Assert.Equal("", Run(form, "GetOldestFileFortheDay", Path.Combine(WorkDir, "empty"), "05"))
+        Assert.Equal("", Run(form, "MergeFilesOfTheDay", Path.Combine(WorkDir, "empty"), "05"))
     End Sub
 End Class
