@@ -7,14 +7,14 @@ Imports System.Text
 ''' </summary>
 Public Class frmMain
     Private Const gbl_Version As String = "Ver 2024 Ver4 ( July 2024 )"
-    Private gbl_Firstfilename As String = "" 'Current drive name that the user can change by selecting a file
-    Private gbl_Lastfilename As String = "" 'Where file was last saved (to)
+    Private gbl_InputFolder As String = "" 'Current folder that the user can change by selecting a file
+    Private gbl_SaveFolder As String = "" 'Where file was last saved (to)
     Private gbl_OffsetSeconds As Integer = 0
     Private gbl_TimeZoneHours As Integer = 2
 #Region "Find file to convert and then convert"
     Private Sub btnFindFile_Click(sender As Object, e As EventArgs) Handles btnFindFile.Click
         OpenFileDialog1.Title = "Please select a file to convert"
-        OpenFileDialog1.InitialDirectory = gbl_Firstfilename
+        OpenFileDialog1.InitialDirectory = gbl_InputFolder
         txtComplete.Text = ""
         ' DoEvents lets the cleared box repaint before the long work that runs on the UI thread.
         System.Windows.Forms.Application.DoEvents()
@@ -22,7 +22,7 @@ Public Class frmMain
             lblSourceFileLocation.Text = OpenFileDialog1.FileName
             ' Keeps the folder of the chosen file, without the trailing separator, as the next
             ' starting folder.
-            gbl_Firstfilename = Mid(OpenFileDialog1.FileName, 1, OpenFileDialog1.FileName.LastIndexOf(Path.DirectorySeparatorChar))
+            gbl_InputFolder = Mid(OpenFileDialog1.FileName, 1, OpenFileDialog1.FileName.LastIndexOf(Path.DirectorySeparatorChar))
 
             Label_Wait.Visible = True
             lblSourceFileLocation.Visible = True
@@ -35,7 +35,7 @@ Public Class frmMain
                 ' Mid is one-based and LastIndexOf zero-based, so +2 starts just after the last
                 ' separator; the first two characters of the file name pick the day. Example:
                 ' C:\Logs\05a.csv gives 05.
-                MergedFile = MergeFilesOfTheDay(gbl_Firstfilename, Mid(OpenFileDialog1.FileName, OpenFileDialog1.FileName.LastIndexOf(Path.DirectorySeparatorChar) + 2, 2))
+                MergedFile = MergeFilesOfTheDay(gbl_InputFolder, Mid(OpenFileDialog1.FileName, OpenFileDialog1.FileName.LastIndexOf(Path.DirectorySeparatorChar) + 2, 2))
                 ' An empty result means the folder had no .csv files, so only the chosen file is
                 ' converted.
                 If MergedFile = "" Then
@@ -129,24 +129,24 @@ Public Class frmMain
             Dim readText2 As String = My.Computer.FileSystem.ReadAllText("ValvoRo_FirstDriveName.cvs", System.Text.Encoding.ASCII)
             readText2 = readText2.Trim
             If Not readText2 = "" Then
-                gbl_Firstfilename = readText2
+                gbl_InputFolder = readText2
             Else
-                gbl_Firstfilename = "C:\"
+                gbl_InputFolder = "C:\"
             End If
         Else
-            gbl_Firstfilename = "C:\"
+            gbl_InputFolder = "C:\"
         End If
 
         If My.Computer.FileSystem.FileExists("ValvoRo_LastdriveName.cvs") Then
             Dim readText3 As String = My.Computer.FileSystem.ReadAllText("ValvoRo_LastdriveName.cvs", System.Text.Encoding.ASCII)
             readText3 = readText3.Trim
             If Not readText3 = "" Then
-                gbl_Lastfilename = readText3
+                gbl_SaveFolder = readText3
             Else
-                gbl_Lastfilename = "C:\"
+                gbl_SaveFolder = "C:\"
             End If
         Else
-            gbl_Lastfilename = "C:\"
+            gbl_SaveFolder = "C:\"
         End If
 
         If My.Computer.FileSystem.FileExists("ValvoRo_OffsetSecond.cvs") Then
@@ -530,14 +530,14 @@ Public Class frmMain
                     MyDataHolder = MyDataHolder & ".csv"
                 End If
                 If Not MyDataHolder = "" Then
-                    FolderBrowserDialog1.SelectedPath = gbl_Lastfilename
+                    FolderBrowserDialog1.SelectedPath = gbl_SaveFolder
                     If FolderBrowserDialog1.ShowDialog = DialogResult.OK Then
                         If My.Computer.FileSystem.FileExists(FolderBrowserDialog1.SelectedPath & "\" & MyDataHolder) Then
                             If MessageBox.Show("There is already a file named: " & vbCrLf & FolderBrowserDialog1.SelectedPath & "\" & MyDataHolder & vbCrLf & "Do you want to continue to overwrite the file??", "Continue?", MessageBoxButtons.YesNo) = DialogResult.Yes Then
                                 ' With the overwrite flag the old file is replaced only by a move
                                 ' that can be made, so a failed save keeps it.
                                 My.Computer.FileSystem.MoveFile("output.txt", FolderBrowserDialog1.SelectedPath & "\" & MyDataHolder, True)
-                                gbl_Lastfilename = FolderBrowserDialog1.SelectedPath
+                                gbl_SaveFolder = FolderBrowserDialog1.SelectedPath
                                 MessageBox.Show("File has been overwritten")
                             Else
                                 MessageBox.Show("File did NOT save")
@@ -545,7 +545,7 @@ Public Class frmMain
                         Else
                             My.Computer.FileSystem.MoveFile("output.txt", FolderBrowserDialog1.SelectedPath & "\" & MyDataHolder)
                             ' The folder is remembered only after a move succeeds.
-                            gbl_Lastfilename = FolderBrowserDialog1.SelectedPath
+                            gbl_SaveFolder = FolderBrowserDialog1.SelectedPath
                             MessageBox.Show("File has been saved")
                         End If
                     End If
@@ -563,8 +563,8 @@ Public Class frmMain
     ''' files are removed.
     ''' </summary>
     Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        My.Computer.FileSystem.WriteAllText("ValvoRo_FirstDriveName.cvs", gbl_Firstfilename, False)
-        My.Computer.FileSystem.WriteAllText("ValvoRo_LastdriveName.cvs", gbl_Lastfilename, False)
+        My.Computer.FileSystem.WriteAllText("ValvoRo_FirstDriveName.cvs", gbl_InputFolder, False)
+        My.Computer.FileSystem.WriteAllText("ValvoRo_LastdriveName.cvs", gbl_SaveFolder, False)
         My.Computer.FileSystem.WriteAllText("ValvoRo_OffsetSecond.cvs", CStr(gbl_OffsetSeconds), False)
         My.Computer.FileSystem.WriteAllText("ValvoRo_TimeZoneHours.cvs", CStr(gbl_TimeZoneHours), False)
         If rdoP10.Checked Then My.Computer.FileSystem.WriteAllText("ValvoRo_Equipment.cvs", "P10", False)
