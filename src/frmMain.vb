@@ -225,7 +225,7 @@ Public Class frmMain
         Dim InputCount As Integer = 0
 
         Dim Totalstr2 As String = ""
-        Dim OLDdATE As Date
+        Dim OldDate As Date
         Dim NewDate As Date
 
         Dim SourceFile As String = "output.txt"
@@ -236,7 +236,7 @@ Public Class frmMain
         If My.Computer.FileSystem.FileExists("output.txt") Then
             Dim NewFileContents As StreamReader = My.Computer.FileSystem.OpenTextFileReader(SourceFile)
             ' Starting a thousand years back makes the first record always pass the gap test.
-            OLDdATE = Now.AddYears(-1000)
+            OldDate = Now.AddYears(-1000)
 
             Do
                 Try
@@ -263,17 +263,17 @@ Public Class frmMain
                             ' kept record means 5 or more. Example: after a kept 10:00:00,
                             ' 10:00:04 is dropped and 10:00:05 is kept. A jump back in time of 5
                             ' seconds or more is kept too.
-                            If NewDate > OLDdATE.AddSeconds(4) Then
+                            If NewDate > OldDate.AddSeconds(4) Then
                                 WriteRecord = True
                             End If
-                            If NewDate < OLDdATE.AddSeconds(-4) Then
+                            If NewDate < OldDate.AddSeconds(-4) Then
                                 WriteRecord = True
                             End If
                             If WriteRecord Then
                                 ' Write out the processed record
                                 Totalstr2 = Totalstr2 & MyCounter.ToString & "," & Totalstr & vbCrLf
                                 MyCounter = MyCounter + 1 'the last increment by 1
-                                OLDdATE = NewDate
+                                OldDate = NewDate
                                 ' The count is of lines read, so a flush happens only when a kept
                                 ' line falls on a multiple of 1000; the write after the loop saves
                                 ' the rest. Flushing stops the string from growing without end.
@@ -287,7 +287,7 @@ Public Class frmMain
                             ' Write out the processed record
                             Totalstr2 = Totalstr2 & MyCounter.ToString & "," & Totalstr & vbCrLf
                             MyCounter = MyCounter + 1 'the last increment by 1
-                            OLDdATE = NewDate
+                            OldDate = NewDate
                             If InputCount Mod 1000 = 0 Then
                                 My.Computer.FileSystem.WriteAllText("output.tmp", Totalstr2, True)
                                 Totalstr2 = ""
@@ -521,29 +521,29 @@ Public Class frmMain
     ''' </summary>
     Private Sub SaveTheResults()
         Try
-            Dim MyDataHolder As String = ""
-            MyDataHolder = InputBox("Enter File Name to save for Satelite Rally program:" & vbCrLf & vbCrLf & "Use the following format XDnnn" & vbCrLf & "where X=ValvoRo D=Day nnn=Competor Number")
-            If Not MyDataHolder = "" Then
-                If MyDataHolder.Contains(".") Then
-                    MyDataHolder = Mid(MyDataHolder, 1, MyDataHolder.IndexOf(".")) & ".csv"
+            Dim SaveFileName As String = ""
+            SaveFileName = InputBox("Enter File Name to save for Satelite Rally program:" & vbCrLf & vbCrLf & "Use the following format XDnnn" & vbCrLf & "where X=ValvoRo D=Day nnn=Competor Number")
+            If Not SaveFileName = "" Then
+                If SaveFileName.Contains(".") Then
+                    SaveFileName = Mid(SaveFileName, 1, SaveFileName.IndexOf(".")) & ".csv"
                 Else
-                    MyDataHolder = MyDataHolder & ".csv"
+                    SaveFileName = SaveFileName & ".csv"
                 End If
-                If Not MyDataHolder = "" Then
+                If Not SaveFileName = "" Then
                     FolderBrowserDialog1.SelectedPath = gbl_SaveFolder
                     If FolderBrowserDialog1.ShowDialog = DialogResult.OK Then
-                        If My.Computer.FileSystem.FileExists(FolderBrowserDialog1.SelectedPath & "\" & MyDataHolder) Then
-                            If MessageBox.Show("There is already a file named: " & vbCrLf & FolderBrowserDialog1.SelectedPath & "\" & MyDataHolder & vbCrLf & "Do you want to continue to overwrite the file??", "Continue?", MessageBoxButtons.YesNo) = DialogResult.Yes Then
+                        If My.Computer.FileSystem.FileExists(FolderBrowserDialog1.SelectedPath & "\" & SaveFileName) Then
+                            If MessageBox.Show("There is already a file named: " & vbCrLf & FolderBrowserDialog1.SelectedPath & "\" & SaveFileName & vbCrLf & "Do you want to continue to overwrite the file??", "Continue?", MessageBoxButtons.YesNo) = DialogResult.Yes Then
                                 ' With the overwrite flag the old file is replaced only by a move
                                 ' that can be made, so a failed save keeps it.
-                                My.Computer.FileSystem.MoveFile("output.txt", FolderBrowserDialog1.SelectedPath & "\" & MyDataHolder, True)
+                                My.Computer.FileSystem.MoveFile("output.txt", FolderBrowserDialog1.SelectedPath & "\" & SaveFileName, True)
                                 gbl_SaveFolder = FolderBrowserDialog1.SelectedPath
                                 MessageBox.Show("File has been overwritten")
                             Else
                                 MessageBox.Show("File did NOT save")
                             End If
                         Else
-                            My.Computer.FileSystem.MoveFile("output.txt", FolderBrowserDialog1.SelectedPath & "\" & MyDataHolder)
+                            My.Computer.FileSystem.MoveFile("output.txt", FolderBrowserDialog1.SelectedPath & "\" & SaveFileName)
                             ' The folder is remembered only after a move succeeds.
                             gbl_SaveFolder = FolderBrowserDialog1.SelectedPath
                             MessageBox.Show("File has been saved")
