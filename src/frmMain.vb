@@ -68,7 +68,6 @@ Public Class frmMain
     ''' at all; otherwise the name is returned even if nothing matched.
     ''' </summary>
     Private Function MergeFilesOfTheDay(PathToCheck As String, DayToCheck As String)
-        Dim DirToLoopThrough As String = ""
         Dim CombinedOutput As String = "CombinedOutput.txt"
         Dim TempFilename As String = ""
         ' The merge appends, so an old combined file must go first or its records would be
@@ -76,20 +75,18 @@ Public Class frmMain
         If My.Computer.FileSystem.FileExists(CombinedOutput) Then
             My.Computer.FileSystem.DeleteFile(CombinedOutput)
         End If
-        DirToLoopThrough = Path.GetDirectoryName(PathToCheck) 'the original path and drive name
 
         Dim FilesInDir = Directory.GetFiles(PathToCheck, "*.csv")
 
         Array.Sort(FilesInDir)
         If FilesInDir.Count > 0 Then
 
-            Dim TempFile As String = FilesInDir.First()
             Dim TotalFilesInDir As Integer = FilesInDir.Count - 1
             For MyCount As Integer = 0 To TotalFilesInDir
-                TempFilename = Path.GetFileName(FilesInDir(MyCount).ToString())
+                TempFilename = Path.GetFileName(FilesInDir(MyCount))
                 TempFilename = UCase(TempFilename)
                 If Mid(TempFilename, 1, 2) = UCase(DayToCheck) Then
-                    lstMergedFiles.Items.Add($"{MyCount.ToString()}:{TempFilename}")
+                    lstMergedFiles.Items.Add($"{MyCount}:{TempFilename}")
                     ' The upper-cased name still opens because Windows paths ignore case.
                     CopyDataToMasterFile(CombinedOutput, PathToCheck & "\" & TempFilename)
                 End If
