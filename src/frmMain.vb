@@ -49,7 +49,7 @@ Public Class frmMain
 
             Label_Wait.Visible = False
             lblSourceFileLocation.Visible = False
-            'Next lines are to actually process a GPX file to a CVS file
+            'Next lines are to actually process a GPX file to a CSV file
             If rdoGPXFiles.Checked Then
                 Dim strSourceFileName As String = ""
                 strSourceFileName = Mid(lblSourceFileLocation.Text, lblSourceFileLocation.Text.LastIndexOf(Path.DirectorySeparatorChar) + 2).Trim
