@@ -294,8 +294,6 @@ Public Class frmMain
 
                     End If
                 Catch ex As Exception
-                    Dim MyError As String = ""
-                    MyError = ex.Message
                 End Try
             Loop Until MyInput Is Nothing
             If Not Totalstr2 = "" Then
@@ -397,8 +395,6 @@ Public Class frmMain
                 End If
 
             Catch ex As Exception
-                Dim MyError As String = ""
-                MyError = ex.Message
             End Try
 
         Loop Until MyInput Is Nothing
@@ -494,8 +490,6 @@ Public Class frmMain
                     If Not CollectInput Then BufferInput = ""
                 End If
             Catch ex As Exception
-                Dim MyError As String = ""
-                MyError = ex.Message
             End Try
         Loop Until MyInput Is Nothing
         NewFileContents.Close()
